@@ -164,6 +164,8 @@ Public Class clsMyFunktionsstelle
         conn.OpenConnection()
         daten = SelectOne()
         conn.CloseConnection(True)
+        ' SelectOne leaves the members of the last record when no row matches.
+        If daten.Rows.Count = 0 Then Throw New Exception("Funktionstelle " & Nr & " nicht gefunden.")
 
         Try
 
