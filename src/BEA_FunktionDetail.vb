@@ -134,10 +134,10 @@ Public Class BEA_FunktionDetail
 
     End Sub
     Sub Set_EditFunctions()
-
+        ToolStripButton1.Visible = Me.m_Show_Editfunctions
     End Sub
     Sub Set_ShowToolbar()
-
+        ToolStrip1.Visible = Me.m_Show_Toolbar
     End Sub
     Public Sub New()
         InitializeComponent()
