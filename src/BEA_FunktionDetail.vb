@@ -17,7 +17,7 @@ Public Class BEA_FunktionDetail
     Private m_Show_Editfunctions As Boolean = True
     Dim FS As New _FunktionDetail.DB.clsMyFunktionsstelle
 
-    <System.ComponentModel.DefaultValue("data source=dbserver.example;initial catalog=BEA;persist security info=False;workstation id=WORKSTATION01;packet size=4096;user id=sa;password=<password>")>
+    <System.ComponentModel.DefaultValue(CStr(Nothing))>
     <System.ComponentModel.Description("ConnectionString")>
     <System.ComponentModel.Category("Options")>
     Public Property ConnectionString As String
@@ -36,7 +36,7 @@ Public Class BEA_FunktionDetail
         End Set
     End Property
 
-    <System.ComponentModel.DefaultValue(1)>
+    <System.ComponentModel.DefaultValue(-1)>
     <System.ComponentModel.Description("ThemaNr")>
     <System.ComponentModel.Category("Options")>
     Public Property FunktionNr() As Integer
@@ -77,7 +77,7 @@ Public Class BEA_FunktionDetail
             End If
         End Set
     End Property
-    <System.ComponentModel.DefaultValue("h:\tssettings\themenmgmt")>
+    <System.ComponentModel.DefaultValue("h:\tssettings\bea")>
     <System.ComponentModel.Description("Temp Filepath")>
     <System.ComponentModel.Category("Options")>
     Public Property TempFilePath() As String
@@ -141,7 +141,8 @@ Public Class BEA_FunktionDetail
     End Sub
     Public Sub New()
         InitializeComponent()
-        Me.ConnectionString = "data source=dbserver.example;initial catalog=BEA;persist security info=False;workstation id=WORKSTATION01;packet size=4096;user id=sa;password=<password>"
+        ' The connection string "BEA" comes from the host's configuration file, not from this code.
+        Me.ConnectionString = System.Configuration.ConfigurationManager.ConnectionStrings("BEA")?.ConnectionString
         Me.Mitarbeiternr = 1
         ' -1 differs from the field's initial 0, so the setter runs get_data while the control is
         ' still being built, and ConnectionString must already be set above.

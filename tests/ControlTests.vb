@@ -88,6 +88,7 @@ Public Class ControlTests
 
     <Fact>
     Public Sub ConnectionString_ReachesLaterLoads()
+        Assert.Equal(SqlServerFixture.Verbindung, m_Detail.ConnectionString)
         m_Detail.ConnectionString = "data source=127.0.0.1,1;initial catalog=BEA;user id=sa;password=x;Connect Timeout=3"
         Assert.Equal(m_Detail.ConnectionString, _FunktionDetail.Globals.conn.sConnectionString)
         Assert.ThrowsAny(Of Exception)(Sub() m_Detail.Refresh_Details())

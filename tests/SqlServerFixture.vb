@@ -1,13 +1,13 @@
 Imports System.IO
 ''' <summary>
 ''' Starts the SQL Server stand-in with BEA.sql and sample.sql for the tests of the collection
-''' "BEA" and ends it after them. The control's default connection string reaches it through the
+''' "BEA" and ends it after them. The connection string "BEA" of App.config reaches it through the
 ''' hosts line for dbserver.example.
 ''' </summary>
 Public Class SqlServerFixture
     Implements IDisposable
 
-    Public Const Verbindung As String = "data source=dbserver.example;initial catalog=BEA;persist security info=False;workstation id=WORKSTATION01;packet size=4096;user id=sa;password=<password>"
+    Public Shared ReadOnly Verbindung As String = Configuration.ConfigurationManager.ConnectionStrings("BEA").ConnectionString
     Private ReadOnly m_Server As Process
 
     Public Sub New()

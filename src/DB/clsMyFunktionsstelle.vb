@@ -162,8 +162,11 @@ Public Class clsMyFunktionsstelle
 
         iFunktionstelleNr = Nr
         conn.OpenConnection()
-        daten = SelectOne()
-        conn.CloseConnection(True)
+        Try
+            daten = SelectOne()
+        Finally
+            conn.CloseConnection(True)
+        End Try
         ' SelectOne leaves the members of the last record when no row matches.
         If daten.Rows.Count = 0 Then Throw New Exception("Funktionstelle " & Nr & " nicht gefunden.")
 
@@ -186,8 +189,11 @@ Public Class clsMyFunktionsstelle
         daMutiert_am = Now
 
         conn.OpenConnection()
-        Update()
-        conn.CloseConnection(True)
+        Try
+            Update()
+        Finally
+            conn.CloseConnection(True)
+        End Try
         Neuer_Datensatz = False
 
     End Function
@@ -220,8 +226,11 @@ Public Class clsMyFunktionsstelle
         iMutierer = Mitarbeiternr
 
         conn.OpenConnection()
-        Insert()
-        conn.CloseConnection(True)
+        Try
+            Insert()
+        Finally
+            conn.CloseConnection(True)
+        End Try
 
         Neuer_Datensatz = True
         Return dbkey
@@ -243,8 +252,11 @@ Public Class clsMyFunktionsstelle
         daMutiert_am = Now
         iMutierer = Mitarbeiternr
         conn.OpenConnection()
-        Update()
-        conn.CloseConnection(True)
+        Try
+            Update()
+        Finally
+            conn.CloseConnection(True)
+        End Try
 
         Neuer_Datensatz = False
 
@@ -263,8 +275,11 @@ Public Class clsMyFunktionsstelle
         cpMainConnectionProvider = conn
 
         conn.OpenConnection()
-        MyBase.Delete()
-        conn.CloseConnection(True)
+        Try
+            MyBase.Delete()
+        Finally
+            conn.CloseConnection(True)
+        End Try
 
         Neuer_Datensatz = False
 
@@ -297,8 +312,11 @@ Public Class clsMyFunktionsstelle
         cpMainConnectionProvider = _FunktionDetail.conn
 
         conn.OpenConnection()
-        Insert()
-        conn.CloseConnection(True)
+        Try
+            Insert()
+        Finally
+            conn.CloseConnection(True)
+        End Try
 
         Neuer_Datensatz = True
         Return dbkey
