@@ -244,7 +244,7 @@ Public Class BEA_FunktionDetail
     ''' <summary>
     ''' Relays the double-click from the linked-records list unchanged to the host.
     ''' </summary>
-    Private Sub Beziehungen1_C1Bezeihungen_DoubleClicked(keyvalue As Integer, Typ As String, NewWindows As Boolean) Handles Beziehungen1.C1Beziehungen_DoubleClicked
+    Private Sub Beziehungen1_C1Beziehungen_DoubleClicked(keyvalue As Integer, Typ As String, NewWindows As Boolean) Handles Beziehungen1.C1Beziehungen_DoubleClicked
         RaiseEvent Beziehungen_DoubleClicked(keyvalue, Typ, NewWindows)
     End Sub
 End Class
