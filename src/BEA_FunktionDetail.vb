@@ -197,8 +197,7 @@ Public Class BEA_FunktionDetail
         cbAktiv.Checked = FS.bAktiv.Value
         txtParent.Text = FS.Get_Parent
 
-        Dim dt As New DataTable
-        dt = FS.Get_Mitarbeiterdaten
+        Dim dt As DataTable = FS.Get_Mitarbeiterdaten
         ' Clearing first makes the grid rebind to the new table instead of keeping the old
         ' binding.
         C1Mitarbeiter.DataSource = Nothing

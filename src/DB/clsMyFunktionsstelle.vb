@@ -65,14 +65,12 @@ Public Class clsMyFunktionsstelle
     Public Function Get_Parent() As String
 
         Dim F As New clsFunktionstelle
-        Dim ret As String
 
         Try
             F.cpMainConnectionProvider = conn
-            F.iFunktionstelleNr = CInt(CStr(iParentID.Value))
+            F.iFunktionstelleNr = iParentID.Value
             F.SelectOne()
-            ret = F.sBezeichnung.Value
-            Return ret
+            Return F.sBezeichnung.Value
         Catch ex As Exception
             Return ""
         Finally
@@ -92,7 +90,7 @@ Public Class clsMyFunktionsstelle
         MySqlCommand.Connection = m_scoMainConnection
 
         Try
-            MySqlCommand.Parameters.Add(New SqlClient.SqlParameter("@Funktionstellenr", SqlDbType.Int, 4, ParameterDirection.Input, True, CType(10, Byte), CType(0, Byte), "", DataRowVersion.Proposed, iFunktionstelleNr.Value))
+            MySqlCommand.Parameters.Add(New SqlClient.SqlParameter("@Funktionstellenr", SqlDbType.Int, 4, ParameterDirection.Input, True, 10, 0, "", DataRowVersion.Proposed, iFunktionstelleNr.Value))
 
             ' A locally created connection is opened here and closed in Finally. Otherwise the
             ' command joins the provider's pending transaction, if there is one.
@@ -132,7 +130,7 @@ Public Class clsMyFunktionsstelle
         MySqlCommand.Connection = m_scoMainConnection
 
         Try
-            MySqlCommand.Parameters.Add(New SqlClient.SqlParameter("@Funktionstellenr", SqlDbType.Int, 4, ParameterDirection.Input, True, CType(10, Byte), CType(0, Byte), "", DataRowVersion.Proposed, iFunktionstelleNr.Value))
+            MySqlCommand.Parameters.Add(New SqlClient.SqlParameter("@Funktionstellenr", SqlDbType.Int, 4, ParameterDirection.Input, True, 10, 0, "", DataRowVersion.Proposed, iFunktionstelleNr.Value))
 
             If m_bMainConnectionIsCreatedLocal Then
                 m_scoMainConnection.Open()
