@@ -31,9 +31,6 @@ Public Class clsMyFunktionsstelle
 
     Public Sub Dispose()
         MyBase.Dispose()
-        Try
-        Catch
-        End Try
     End Sub
 
     ''' <summary>
@@ -167,12 +164,6 @@ Public Class clsMyFunktionsstelle
         End Try
         ' SelectOne leaves the members of the last record when no row matches.
         If daten.Rows.Count = 0 Then Throw New Exception("Funktionstelle " & Nr & " nicht gefunden.")
-
-        Try
-
-        Catch E As Exception
-
-        End Try
         ' The changer's name is looked up after the connection is closed, through Get_Mutierer's
         ' own query.
         MutiererText = Get_Mutierer(iMutierer.Value)
