@@ -101,10 +101,10 @@ Public Class clsMyFunktionsstelle
 
             Return dt_ds
 
-        Catch SqlException As Exception
+        Catch ex As Exception
             ' The original error is kept as the inner exception, and the message names the
             ' procedure.
-            Throw New Exception("_FunktionenDetail::sp_get_FunktionstelleMitarbeiter::Error occured.", SqlException)
+            Throw New Exception("_FunktionenDetail::sp_get_FunktionstelleMitarbeiter::Error occured.", ex)
         Finally
             If m_bMainConnectionIsCreatedLocal Then
                 m_scoMainConnection.Close()
@@ -139,8 +139,8 @@ Public Class clsMyFunktionsstelle
 
             Return dt_ds
 
-        Catch SqlException As Exception
-            Throw New Exception("_FunktionenDetail::sp_get_funktionstelle_beziehungen::Error occured.", SqlException)
+        Catch ex As Exception
+            Throw New Exception("_FunktionenDetail::sp_get_funktionstelle_beziehungen::Error occured.", ex)
         Finally
             If m_bMainConnectionIsCreatedLocal Then
                 m_scoMainConnection.Close()
